@@ -8,6 +8,7 @@ Imports System.Threading
 ''' settings that Prf_Crg reads before the form is made.
 ''' </summary>
 Public Class FrmTests
+   Implements IDisposable
    Private ReadOnly Prf As Global.CrgIfoLat.My.MySettings = Global.CrgIfoLat.My.MySettings.Default
    Private ReadOnly FldrBas As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
@@ -24,6 +25,64 @@ Public Class FrmTests
          .Min = "45"
       End With
    End Sub
+
+   Private _Svr As Process
+   Private ReadOnly Fch As New DateTime(2026, 3, 4, 10, 30, 15)
+
+   Public Sub Dispose() Implements IDisposable.Dispose
+      If _Svr IsNot Nothing Then _Svr.Kill()
+   End Sub
+
+   ''' <summary>
+   ''' Makes database Ventas (Ventas.db, table Clientes) with sqlite3 and starts the SQL Server
+   ''' stand-in on a free port, which the server setting then names.
+   ''' </summary>
+   Private Sub Svr_Ini()
+      Sqlite_Eje("CREATE TABLE Clientes (Id INTEGER PRIMARY KEY, Nom TEXT, Cnt SMALLINT, Act BIT, Fch DATETIME, Prc DECIMAL(10,4));")
+      Dim Lsn As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+      Lsn.Start()
+      Dim Prt As Integer = CType(Lsn.LocalEndpoint, Net.IPEndPoint).Port
+      Lsn.Stop()
+      _Svr = Process.Start(New ProcessStartInfo("mono", String.Format("SqlSvr.exe {0} ""{1}""", Prt, FldrBas)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
+      _Svr.StandardOutput.ReadLine()
+      Prf.Svr = "localhost," & Prt
+   End Sub
+
+   Private Function Sqlite_Eje(ByVal Sql As String) As String
+      Dim Prc As Process = Process.Start(New ProcessStartInfo("sqlite3", """" & Path.Combine(FldrBas, "Ventas.db") & """") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+      Prc.StandardInput.WriteLine(Sql)
+      Prc.StandardInput.Close()
+      Dim Sal As String = Prc.StandardOutput.ReadToEnd()
+      Prc.WaitForExit()
+      Return Sal.Trim()
+   End Function
+
+   ''' <summary>
+   ''' Writes an archive to RcpIn holding the export of dbo.Clientes, rows of Id, Nom, Cnt, Act,
+   ''' Fch and Prc, as DataTable.WriteXml and WriteXmlSchema write it.
+   ''' </summary>
+   Private Function Arch_Crr(ByVal Nom As String, ByVal ParamArray Flas As Object()()) As String
+      Dim DT As New Data.DataTable("Clientes")
+      DT.Columns.Add("Id", GetType(Integer))
+      DT.Columns.Add("Nom", GetType(String))
+      DT.Columns.Add("Cnt", GetType(Short))
+      DT.Columns.Add("Act", GetType(Boolean))
+      DT.Columns.Add("Fch", GetType(DateTime))
+      DT.Columns.Add("Prc", GetType(Decimal))
+      For Each Fla As Object() In Flas
+         DT.Rows.Add(Fla)
+      Next
+      Dim Arch As String = Path.Combine(FldrBas, "RcpIn", Nom)
+      Using Zip As ZipArchive = ZipFile.Open(Arch, ZipArchiveMode.Create)
+         Using Stm As Stream = Zip.CreateEntry("Exp_dbo.Clientes_01.xml").Open()
+            DT.WriteXml(Stm)
+         End Using
+         Using Stm As Stream = Zip.CreateEntry("Exp_dbo.Clientes_01.xsc").Open()
+            DT.WriteXmlSchema(Stm)
+         End Using
+      End Using
+      Return Arch
+   End Function
 
    Private Function Frm_Ini() As Global.CrgIfoLat.CrgIfoLat
       Dim Frm As New Global.CrgIfoLat.CrgIfoLat
@@ -154,6 +213,55 @@ Public Class FrmTests
          Assert.EndsWith("Fin", Log_Obt(Frm))
       End Using
       Assert.True(File.Exists(Arch))
+   End Sub
+
+   <Fact>
+   Public Sub Load_InsertsEachArchive_SkipsDuplicateKey_MovesToBak()
+      Svr_Ini()
+      ' The archives are read in directory order, so the duplicate row is the same in both.
+      Dim Fla1 As Object() = {1, "O'Brien", 7S, True, Fch, 12.3457D}
+      Arch_Crr("a.zip", Fla1, New Object() {2, New String("x"c, 4001), -3S, False, DBNull.Value, DBNull.Value})
+      Arch_Crr("b.zip", Fla1, New Object() {3, "Ana", 0S, True, Fch, 0.5D})
+      Using Frm As Global.CrgIfoLat.CrgIfoLat = Frm_Ini()
+         Frm.cmdCrg.PerformClick()
+         Dim Log As String = Log_Obt(Frm)
+         Assert.Contains("    2 registro(s) procesando(s), 2 Insertado(s).", Log)
+         Assert.Contains("    2 registro(s) procesando(s), 1 Insertado(s).", Log)
+         Assert.EndsWith("Fin", Log)
+      End Using
+      Assert.Equal("1|O'Brien|7|7|1|2026-03-04 10:30:15|12.3457" & vbLf & "2|xxxxxxxx|4001|-3|0||" & vbLf & "3|Ana|3|0|1|2026-03-04 10:30:15|0.5",
+                   Sqlite_Eje("SELECT Id, substr(Nom, 1, 8), length(Nom), Cnt, Act, Fch, Prc FROM Clientes ORDER BY Id;"))
+      Assert.True(File.Exists(Path.Combine(FldrBas, "Bak", "a.zip")))
+      Assert.True(File.Exists(Path.Combine(FldrBas, "Bak", "b.zip")))
+      Assert.Empty(Directory.GetFiles(Path.Combine(FldrBas, "RcpIn")))
+      Assert.Empty(Directory.GetFiles(Path.Combine(FldrBas, "Tmp")))
+   End Sub
+
+   <Fact>
+   Public Sub Scripts_WriteEachInsertWithLiterals()
+      Svr_Ini()
+      Arch_Crr("a.zip", New Object() {1, "O'Brien", 7S, True, Fch, 12.34567D}, New Object() {2, "Ana", -3S, False, Fch, 0.5D})
+      Using Frm As Global.CrgIfoLat.CrgIfoLat = Frm_Ini()
+         Frm.chkGnrScrpt.Checked = True
+         Frm.cmdCrg.PerformClick()
+      End Using
+      Dim Ins As String = "INSERT INTO [dbo].[Clientes]" & vbCrLf & "([Id], [Nom], [Cnt], [Act], [Fch], [Prc]) " & vbCrLf & "VALUES " & vbCrLf
+      Assert.Equal(String.Format("{0}(1, 'O''Brien', 7, 1, '20260304 10:30:15', 12.3457){1}{0}(2, 'Ana', -3, 0, '20260304 10:30:15', 0.5000){1}", Ins, Environment.NewLine),
+                   File.ReadAllText(Path.Combine(FldrBas, String.Format("Script_dbo.Clientes_{0:yyyyMMdd}.sql", Now))))
+      Assert.Equal(String.Format("GO{0}GO{0}", Environment.NewLine), File.ReadAllText(Path.Combine(FldrBas, "Script.sql")))
+   End Sub
+
+   <Fact>
+   Public Sub Cancel_StopsAtTheFirstTable_ArchiveStays()
+      Svr_Ini()
+      Dim Arch As String = Arch_Crr("a.zip", New Object() {1, "Ana", 1S, True, Fch, 1D})
+      Using Frm As Global.CrgIfoLat.CrgIfoLat = Frm_Ini()
+         Frm.cmdCnc.PerformClick()
+         Frm.cmdCrg.PerformClick()
+         Assert.EndsWith("Cancelando..." & vbLf & "Proceso cancelado por el usuario.", Log_Obt(Frm))
+      End Using
+      Assert.True(File.Exists(Arch))
+      Assert.Equal("", Sqlite_Eje("SELECT * FROM Clientes;"))
    End Sub
 
    <Fact>

@@ -265,6 +265,18 @@ Public Class FrmTests
    End Sub
 
    <Fact>
+   Public Sub Help_OpensTheFileBesideTheProgramAtItsContents()
+      Using Frm As Global.CrgIfoLat.CrgIfoLat = Frm_Ini()
+         Assert.Equal(HelpNavigator.TableOfContents, Frm.hpPro.GetHelpNavigator(Frm))
+         Dim Arch As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(Global.CrgIfoLat.CrgIfoLat).Assembly.CodeBase).LocalPath), Frm.hpPro.HelpNamespace)
+         Dim Txt As String = Text.Encoding.ASCII.GetString(File.ReadAllBytes(Arch))
+         Assert.StartsWith("ITSF", Txt)
+         Assert.Contains("/CrgIfoLat.hhc", Txt)
+         Assert.Contains("/CrgIfoLat.htm", Txt)
+      End Using
+   End Sub
+
+   <Fact>
    Public Sub MgrZip_ReplacesFilesLeftByAnEarlierRun()
       Dim FldrTmp As String = Path.Combine(FldrBas, "Tmp")
       Directory.CreateDirectory(FldrTmp)

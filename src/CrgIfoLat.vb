@@ -193,9 +193,9 @@ Public Class CrgIfoLat
                Catch ex As SqlException
                   Ins_Ok = False
                   ' A failed insert is not counted and does not stop the loop; the next row is
-                  ' still tried. A message box is shown only when the error code differs from this
-                  ' value.
-                  If ex.ErrorCode <> -2146232060 Then
+                  ' still tried. A message box is shown unless the row's key is already there
+                  ' (2627, duplicate key).
+                  If ex.Number <> 2627 Then
                      Msg = String.Format("Error: {0}" & vbCrLf & "Sección: {1}", ex.Message, Prc)
                      MsgBox(Msg, MsgBoxStyle.Critical)
                   End If
@@ -446,6 +446,8 @@ Public Class CrgIfoLat
                Catch ex As Exception
                   Msg_Set(ex.Message)
                End Try
+            Else
+               Msg_Set(ErrZip.Message)
             End If
          Next
          Msg_Set("----------------------------")

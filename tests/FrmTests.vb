@@ -38,7 +38,7 @@ Public Class FrmTests
    ''' stand-in on a free port, which the server setting then names.
    ''' </summary>
    Private Sub Svr_Ini()
-      Sqlite_Eje("CREATE TABLE Clientes (Id INTEGER PRIMARY KEY, Nom TEXT, Cnt SMALLINT, Act BIT, Fch DATETIME, Prc DECIMAL(10,4));")
+      Sqlite_Eje("CREATE TABLE Clientes (Id INTEGER PRIMARY KEY, Nom TEXT NOT NULL, Cnt SMALLINT, Act BIT, Fch DATETIME, Prc DECIMAL(10,4));")
       Dim Lsn As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
       Lsn.Start()
       Dim Prt As Integer = CType(Lsn.LocalEndpoint, Net.IPEndPoint).Port
@@ -216,19 +216,33 @@ Public Class FrmTests
    End Sub
 
    <Fact>
-   Public Sub Load_InsertsEachArchive_SkipsDuplicateKey_MovesToBak()
+   Public Sub Load_InsertsEachArchive_SkipsDuplicateKey_ShowsOtherErrors_MovesToBak()
       Svr_Ini()
-      ' The archives are read in directory order, so the duplicate row is the same in both.
-      Dim Fla1 As Object() = {1, "O'Brien", 7S, True, Fch, 12.3457D}
-      Arch_Crr("a.zip", Fla1, New Object() {2, New String("x"c, 4001), -3S, False, DBNull.Value, DBNull.Value})
-      Arch_Crr("b.zip", Fla1, New Object() {3, "Ana", 0S, True, Fch, 0.5D})
+      ' The archives are read in directory order, so the duplicate row and the row that Nom's
+      ' NOT NULL refuses are the same in both.
+      Dim Fla1 As Object() = {1, "O'Brien", 7S, True, Fch, 12.3457D}, Fla4 As Object() = {4, DBNull.Value, 0S, True, Fch, 1D}
+      Arch_Crr("a.zip", Fla1, New Object() {2, New String("x"c, 4001), -3S, False, DBNull.Value, DBNull.Value}, Fla4)
+      Arch_Crr("b.zip", Fla1, New Object() {3, "Ana", 0S, True, Fch, 0.5D}, Fla4)
+      Dim Cjs As New List(Of String)
+      Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+      AddHandler Tmr.Tick,
+         Sub()
+            For Each Cja As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) TypeOf F IsNot Global.CrgIfoLat.CrgIfoLat).ToList()
+               Cjs.Add(CStr(Cja.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Cja)))
+               Cja.Close()
+            Next
+         End Sub
       Using Frm As Global.CrgIfoLat.CrgIfoLat = Frm_Ini()
+         Tmr.Start()
          Frm.cmdCrg.PerformClick()
+         Tmr.Dispose()
          Dim Log As String = Log_Obt(Frm)
-         Assert.Contains("    2 registro(s) procesando(s), 2 Insertado(s).", Log)
-         Assert.Contains("    2 registro(s) procesando(s), 1 Insertado(s).", Log)
+         Assert.Contains("    3 registro(s) procesando(s), 2 Insertado(s).", Log)
+         Assert.Contains("    3 registro(s) procesando(s), 1 Insertado(s).", Log)
          Assert.EndsWith("Fin", Log)
       End Using
+      Assert.Equal(2, Cjs.Count)
+      Assert.All(Cjs, Sub(Cja) Assert.Matches("NOT NULL constraint failed: Clientes.Nom(.|\n)*Sección: Ejecutando comando$", Cja))
       Assert.Equal("1|O'Brien|7|7|1|2026-03-04 10:30:15|12.3457" & vbLf & "2|xxxxxxxx|4001|-3|0||" & vbLf & "3|Ana|3|0|1|2026-03-04 10:30:15|0.5",
                    Sqlite_Eje("SELECT Id, substr(Nom, 1, 8), length(Nom), Cnt, Act, Fch, Prc FROM Clientes ORDER BY Id;"))
       Assert.True(File.Exists(Path.Combine(FldrBas, "Bak", "a.zip")))

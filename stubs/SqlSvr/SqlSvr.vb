@@ -117,7 +117,8 @@ Module SqlSvr
 
    ''' <summary>
    ''' RPC to sp_executesql: the first value is the statement, the second the declared parameters,
-   ''' the others are bound by their names.
+   ''' the others are bound by their names. SQLite's errors go back with its code as the number,
+   ''' but a UNIQUE constraint (a duplicate key) as SQL Server's 2627.
    ''' </summary>
    Private Sub Rpc_Pro(ByVal Msg As Byte(), ByVal Cnn As SqliteConnection, ByVal Bw As BinaryWriter)
       Dim Pos As Integer = BitConverter.ToInt32(Msg, 0)
@@ -139,7 +140,7 @@ Module SqlSvr
          Bw.Write(CByte(&H79)) : Bw.Write(0)
          Done_Esc(Bw, &HFE, 0, 0)
       Catch ex As SqliteException
-         Err_Esc(Bw, CInt(ex.ErrorCode), ex.Message)
+         Err_Esc(Bw, If(ex.Message.Contains("UNIQUE constraint failed"), 2627, CInt(ex.ErrorCode)), ex.Message)
          Done_Esc(Bw, &HFE, 2, 0)
       End Try
    End Sub

@@ -125,8 +125,8 @@ Public Class CrgIfoLat
       Dim NroReg As Integer = 0, NroIns As Integer = 0
       Dim Msg As String = "", Prc As String = ""
 
-      Dim Sel As String, Vlr As String, Ins As String
-      Dim CmsIns As SqlCommand
+      Dim LCam As String, Vlr As String, Ins As String
+      Dim CmdIns As SqlCommand
       Dim TotReg As Integer = 0
       Dim Iniciado As DateTime, Horas As TimeSpan
 
@@ -140,7 +140,7 @@ Public Class CrgIfoLat
             DT.ReadXmlSchema(NomArchSc)
             DT.ReadXml(NomArch)
             TotReg = DT.Rows.Count
-            Sel = LCam_Obt(DT)
+            LCam = LCam_Obt(DT)
             Dim NomTblCtd As String = NomObj_Ctd(NomTbl)
 
             'Lista de parámetros del Insert
@@ -173,7 +173,7 @@ Public Class CrgIfoLat
                Prc = "Preparando Insert"
                ' The script text carries literal values from LCam_VlrObt. The database insert
                ' below uses parameters instead, so the two can differ in formatting.
-               Ins = String.Format("INSERT INTO {0}" & vbCrLf & "({1}) " & vbCrLf & "VALUES " & vbCrLf & "({2})", NomTblCtd, Sel, Vlr)
+               Ins = String.Format("INSERT INTO {0}" & vbCrLf & "({1}) " & vbCrLf & "VALUES " & vbCrLf & "({2})", NomTblCtd, LCam, Vlr)
                If chkGnrScrpt.Checked Then
                   ArchScript_Write(Ins, String.Format("Script_{0}_{1:yyyyMMdd}.sql", NomTbl, Now))
                   ArchScript_Write("GO", "Script.sql")
@@ -181,15 +181,15 @@ Public Class CrgIfoLat
 
                'Ejecuta el insert
                Prc = "Ejecutando comando"
-               ' Placeholders @p0..@pN follow the same column order as Sel, so the value at column
+               ' Placeholders @p0..@pN follow the same column order as LCam, so the value at column
                ' index IC must bind to @pIC.
-               CmsIns = New SqlCommand(String.Format("INSERT INTO {0}" & vbCrLf & "({1}) " & vbCrLf & "VALUES " & vbCrLf & "({2})", NomTblCtd, Sel, SBdPrm.ToString), Cnn)
+               CmdIns = New SqlCommand(String.Format("INSERT INTO {0}" & vbCrLf & "({1}) " & vbCrLf & "VALUES " & vbCrLf & "({2})", NomTblCtd, LCam, SBdPrm.ToString), Cnn)
                For IC As Integer = 0 To DT.Columns.Count - 1
-                  CmsIns.Parameters.AddWithValue("@p" & IC, DR(IC))
+                  CmdIns.Parameters.AddWithValue("@p" & IC, DR(IC))
                Next
                Dim Ins_Ok As Boolean = True
                Try
-                  CmsIns.ExecuteNonQuery()
+                  CmdIns.ExecuteNonQuery()
                Catch ex As SqlException
                   Ins_Ok = False
                   ' A failed insert is not counted and does not stop the loop; the next row is

@@ -411,21 +411,21 @@ Public Class CrgIfoLat
                ' archive is loaded.
                Dim Archs(FTmp_i.Length * 2 - 1) As String, FLs As Integer = 0
                For Each FI2 As System.IO.FileInfo In FTmp_i
-                  Dim Nom As String, PosIni As Integer, PosFin As Integer, FenNom As String, Tbl As String
+                  Dim Nom As String, PosIni As Integer, LngTbl As Integer, NomArchSc As String, Tbl As String
                   Nom = FI2.Name
                   ' The table name is the text between the first and last underscore, so
                   ' "Exp_dbo.Clientes_01.xml" gives "dbo.Clientes". Names need at least two
                   ' underscores, otherwise the length is negative and Substring throws.
                   PosIni = Nom.IndexOf("_") + 1
-                  PosFin = Nom.LastIndexOf("_") - PosIni
+                  LngTbl = Nom.LastIndexOf("_") - PosIni
                   ' The schema is expected beside the XML with the same name and a .xsc extension.
-                  FenNom = FI2.FullName.Replace(".xml", ".xsc")
+                  NomArchSc = FI2.FullName.Replace(".xml", ".xsc")
                   Archs(FLs) = FI2.FullName
                   FLs += 1
-                  Archs(FLs) = FenNom
+                  Archs(FLs) = NomArchSc
                   FLs += 1
-                  Tbl = Nom.Substring(PosIni, PosFin)
-                  CrgDat(FldrBakTmp, Tbl, FI2.FullName, FenNom)
+                  Tbl = Nom.Substring(PosIni, LngTbl)
+                  CrgDat(FldrBakTmp, Tbl, FI2.FullName, NomArchSc)
                   ' Leaving here keeps the temporary files and leaves the archive in RcpIn, so it
                   ' is picked up again on the next run.
                   If _EsCnc Then
